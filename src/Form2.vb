@@ -453,7 +453,7 @@ Public Class Form2
         Me.DateTimePagingView.Enabled = True
         Me.M_Chart.Axis(StandardAxis.PrimaryX).PagingView = DateTimePagingView
 
-        Me.NumericPagingView = New NNumericAxisPagingView(New NRange1DD(-1000, 1000))
+        Me.NumericPagingView = New NNumericAxisPagingView(New NRange1DD(0, 100000))
         Me.NumericPagingView.Enabled = True
         Me.M_Chart.Axis(StandardAxis.PrimaryY).PagingView = NumericPagingView
 

@@ -383,6 +383,7 @@ Public Class FormSyncYaxis
         ' reset
         DateTimePagingView = New NDateTimeAxisPagingView(StartDate, New NDateTimeSpan(DATETIME_SPAN_VALUE, NDateTimeUnit.Second))
         DateTimePagingView.Enabled = True
+        M_Chart.Axis(StandardAxis.PrimaryX).PagingView = DateTimePagingView
 
         ' These ranges must match the ones set in the constructor (-1000..1000 and 0..100) for the
         ' reset to restore the initial view.
