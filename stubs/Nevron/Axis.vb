@@ -115,10 +115,10 @@ Namespace Nevron.Chart
             Thumb = RectangleF.Empty
             If ScrollBar.Visible AndAlso PagingView.Enabled Then
                 Dim height As Single = ScrollBar.ScrollBarHeight.ToPixels(0)
-                Dim view As NRange1DD = ViewRange
-                Track = Place(plot, pos, height, 0, 1)
-                Thumb = Place(plot, pos, height, view.GetValueFactor(PagingView.Window.Begin), view.GetValueFactor(PagingView.Window.End))
                 If draw Then
+                    Dim view As NRange1DD = ViewRange
+                    Track = Place(plot, pos, height, 0, 1)
+                    Thumb = Place(plot, pos, height, view.GetValueFactor(PagingView.Window.Begin), view.GetValueFactor(PagingView.Window.End))
                     g.FillRectangle(Brushes.DimGray, Track)
                     g.FillRectangle(Brushes.Silver, Thumb)
                 End If
