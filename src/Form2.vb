@@ -393,7 +393,9 @@ Public Class Form2
         Me.M_Line1.XValues.Add(Date.Now)
         ' VB's "/" gives a Double, so this is the paged memory in KB with a fraction. For example,
         ' 52,428,800 bytes gives 51200, which is inside the initial 0..100000 primary range.
-        Me.M_Line1.Values.Add(System.Diagnostics.Process.GetCurrentProcess().PagedMemorySize64 / 1024)
+        Using currentProcess As System.Diagnostics.Process = System.Diagnostics.Process.GetCurrentProcess()
+            Me.M_Line1.Values.Add(currentProcess.PagedMemorySize64 / 1024)
+        End Using
 
         Me.M_Line5.XValues.Add(Date.Now)
         ' Random.Next(n) returns 0..n-1, so this gives 0..9999.
@@ -475,6 +477,7 @@ Public Class Form2
         ' from these settings.
         printManager.PageSettings.Landscape = True
         printManager.ShowPrintPreview()
+        modifiedChartControl.Dispose()
     End Sub
 
     ''' <summary>

@@ -412,6 +412,7 @@ Public Class FormSyncYaxis
         manager.PageSettings.Landscape = True
 
         manager.ShowPrintPreview()
+        chartControl.Dispose()
     End Sub
 
     ''' <summary>

@@ -516,6 +516,7 @@ Public Class essaiLinearGauge
             ' show print preview
             .ShowPrintPreview()
         End With
+        chart.Dispose()
     End Sub
 
     Private Function CreateModifiedChartControl() As NChartControl
