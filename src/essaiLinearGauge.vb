@@ -112,13 +112,13 @@ Public Class essaiLinearGauge
         ' instead.
         M_Chart.Axis(StandardAxis.PrimaryX).ScrollBar.ResetButton.Visible = False
 
-        Dim secondaryXAnchor As New NDockAxisAnchor(AxisDockZone.FrontBottom)
-        secondaryXAnchor.BeforeSpace = New NLength(5)
-        M_Chart.Axis(StandardAxis.PrimaryX).Anchor = secondaryXAnchor
+        Dim primaryXanchor As New NDockAxisAnchor(AxisDockZone.FrontBottom)
+        primaryXanchor.BeforeSpace = New NLength(5)
+        M_Chart.Axis(StandardAxis.PrimaryX).Anchor = primaryXanchor
 
         ' for the primary y axis we will use a linear scale configurator
 
-        Dim primaryXscaleCfg As New NLinearScaleConfigurator()
+        Dim primaryYscaleCfg As New NLinearScaleConfigurator()
 
         ' The view and the paging view share the -1000..1000 range. ButtonResetZoom_Click
         ' restores this same range.
@@ -131,11 +131,11 @@ Public Class essaiLinearGauge
         M_Chart.Axis(StandardAxis.PrimaryY).ScrollBar.ScrollBarHeight = New NLength(SCROLLBAR_HIGH)
         M_Chart.Axis(StandardAxis.PrimaryY).ScrollBar.ResetButton.Visible = False
 
-        primaryXscaleCfg.OuterMajorTickStyle.LineStyle.Width = New NLength(1.5F)
-        primaryXscaleCfg.MinorTickCount = 1
-        primaryXscaleCfg.InnerMajorTickStyle.Length = New NLength(0)
-        primaryXscaleCfg.OuterMajorTickStyle.Length = New NLength(5)
-        M_Chart.Axis(StandardAxis.PrimaryY).ScaleConfigurator = primaryXscaleCfg
+        primaryYscaleCfg.OuterMajorTickStyle.LineStyle.Width = New NLength(1.5F)
+        primaryYscaleCfg.MinorTickCount = 1
+        primaryYscaleCfg.InnerMajorTickStyle.Length = New NLength(0)
+        primaryYscaleCfg.OuterMajorTickStyle.Length = New NLength(5)
+        M_Chart.Axis(StandardAxis.PrimaryY).ScaleConfigurator = primaryYscaleCfg
 
         ' add a linear scale configurator to the secondary y axis
 
@@ -158,11 +158,11 @@ Public Class essaiLinearGauge
         secondaryYscaleCfg.OuterMajorTickStyle.Length = New NLength(5)
         M_Chart.Axis(StandardAxis.SecondaryY).ScaleConfigurator = secondaryYscaleCfg
 
-        Dim primaryXAnchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
-        primaryXAnchor.BeforeSpace = New NLength(5)
+        Dim primaryYanchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
+        primaryYanchor.BeforeSpace = New NLength(5)
 
         ' Both Y axes dock on the front-left zone, 5 units apart.
-        M_Chart.Axis(StandardAxis.PrimaryY).Anchor = primaryXAnchor
+        M_Chart.Axis(StandardAxis.PrimaryY).Anchor = primaryYanchor
 
         Dim secondaryYanchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
         secondaryYanchor.BeforeSpace = New NLength(5)
@@ -215,9 +215,9 @@ Public Class essaiLinearGauge
 
         M_Chart2.Axis(StandardAxis.PrimaryX).Visible = False
 
-        Dim secondaryY2anchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
-        secondaryY2anchor.BeforeSpace = New NLength(5)
-        M_Chart2.Axis(StandardAxis.PrimaryY).Anchor = secondaryY2anchor
+        Dim chart2primaryYanchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
+        chart2primaryYanchor.BeforeSpace = New NLength(5)
+        M_Chart2.Axis(StandardAxis.PrimaryY).Anchor = chart2primaryYanchor
 
         'add a guideline to both charts so that the lower x-axis travel is the same for both charts
 
@@ -246,11 +246,11 @@ Public Class essaiLinearGauge
         configurator.OuterMajorTickStyle.LineStyle.Color = Color.WhiteSmoke
         configurator.LabelStyle.TextStyle.FillStyle = New NColorFillStyle(Color.WhiteSmoke)
 
-        primaryXscaleCfg.RulerStyle.FillStyle = New NColorFillStyle(Color.Lime)
-        primaryXscaleCfg.RulerStyle.BorderStyle.Color = Color.Lime
-        primaryXscaleCfg.OuterMinorTickStyle.LineStyle.Color = Color.Lime
-        primaryXscaleCfg.OuterMajorTickStyle.LineStyle.Color = Color.Lime
-        primaryXscaleCfg.LabelStyle.TextStyle.FillStyle = New NColorFillStyle(Color.Lime)
+        primaryYscaleCfg.RulerStyle.FillStyle = New NColorFillStyle(Color.Lime)
+        primaryYscaleCfg.RulerStyle.BorderStyle.Color = Color.Lime
+        primaryYscaleCfg.OuterMinorTickStyle.LineStyle.Color = Color.Lime
+        primaryYscaleCfg.OuterMajorTickStyle.LineStyle.Color = Color.Lime
+        primaryYscaleCfg.LabelStyle.TextStyle.FillStyle = New NColorFillStyle(Color.Lime)
 
         secondaryYscaleCfg.RulerStyle.FillStyle = New NColorFillStyle(Color.Lime)
         secondaryYscaleCfg.RulerStyle.BorderStyle.Color = Color.Lime
@@ -313,7 +313,7 @@ Public Class essaiLinearGauge
         M_Line3 = M_Chart.Series.Add(SeriesType.Line)
         M_Line3.Name = "fake"
         ' Keeps the helper line out of the legend, including the one shown in the print copy.
-        M_Line3.Legend.Mode = SeriesLegendMode.[None]
+        M_Line3.Legend.Mode = SeriesLegendMode.None
 
         M_Line3.UseXValues = True
         M_Line3.MultiLineMode = MultiLineMode.Series
@@ -435,13 +435,13 @@ Public Class essaiLinearGauge
         M_Line2.XValues.Add(Now())
         ' Values fall in [0, 100), matching the secondary Y range that this series is bound
         ' to.
-        M_Line2.Values.Add((rand.NextDouble() * 100))
+        M_Line2.Values.Add(rand.NextDouble() * 100)
 
 
         ' This is a separate random draw, not the value added to M_Line1. It is rounded to 2
         ' decimals, but the "#0.000" formatter shows 3. For example, 0.12345 gives -753.1,
         ' displayed as -753.100.
-        Me.m_NumericDisplay1.Value = Math.Round((rand.NextDouble() * 2000 - 1000), 2)
+        Me.m_NumericDisplay1.Value = Math.Round(rand.NextDouble() * 2000 - 1000, 2)
 
         ' A new 0/1 level is drawn every third tick and repeated on the two ticks between.
         ' Resetting counter to 0 and then adding 1 below keeps it in 1..3, so it never grows
@@ -544,7 +544,7 @@ Public Class essaiLinearGauge
         ' Modify the main title: Change font, font size, font style and alignment
         '
         Dim mainTitle As NLabel = chartControl.Labels.AddHeader("Demo graphique")
-        mainTitle.TextStyle.FontStyle = New NFontStyle("Times New Roman", 18, (FontStyle.Italic))
+        mainTitle.TextStyle.FontStyle = New NFontStyle("Times New Roman", 18, FontStyle.Italic)
         mainTitle.ContentAlignment = ContentAlignment.BottomCenter
         mainTitle.Location = New NPointL(New NLength(50, NRelativeUnit.ParentPercentage), _
                                          New NLength(0, NRelativeUnit.ParentPercentage))
