@@ -139,9 +139,9 @@ Public Class FormSyncYaxis
         LeftAnchor.BeforeSpace = New NLength(5)
         M_Chart.Axis(StandardAxis.PrimaryY).Anchor = LeftAnchor
 
-        Dim rightAnchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
-        rightAnchor.BeforeSpace = New NLength(5)
-        M_Chart.Axis(StandardAxis.SecondaryY).Anchor = rightAnchor
+        Dim secondaryYanchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
+        secondaryYanchor.BeforeSpace = New NLength(5)
+        M_Chart.Axis(StandardAxis.SecondaryY).Anchor = secondaryYanchor
 
 
         ' Add a scroll tool so that the user can scroll the treading chart
@@ -186,17 +186,17 @@ Public Class FormSyncYaxis
         M_Chart2.Axis(StandardAxis.PrimaryY).ScaleConfigurator = rangeScale3
         M_Chart2.Axis(StandardAxis.PrimaryX).Visible = False
 
-        Dim rightAnchor2 As New NDockAxisAnchor(AxisDockZone.FrontLeft)
-        rightAnchor2.BeforeSpace = New NLength(5)
-        M_Chart2.Axis(StandardAxis.PrimaryY).Anchor = rightAnchor2
+        Dim chart2primaryYanchor As New NDockAxisAnchor(AxisDockZone.FrontLeft)
+        chart2primaryYanchor.BeforeSpace = New NLength(5)
+        M_Chart2.Axis(StandardAxis.PrimaryY).Anchor = chart2primaryYanchor
 
         ' Synchronize the secondary axis(X) between the two area
-        Dim slave As New NSideGuideline(PanelSide.Left)
+        Dim sideGuideline As New NSideGuideline(PanelSide.Left)
         ' Aligning the left sides of both plot areas keeps the two X axes at the same pixel
         ' positions even when the Y labels differ in width.
-        slave.Targets.Add(M_Chart)
-        slave.Targets.Add(M_Chart2)
-        NChartControl1.Document.RootPanel.Guidelines.Add(slave)
+        sideGuideline.Targets.Add(M_Chart)
+        sideGuideline.Targets.Add(M_Chart2)
+        NChartControl1.Document.RootPanel.Guidelines.Add(sideGuideline)
 
 
         ' Axe X synchro
@@ -253,7 +253,7 @@ Public Class FormSyncYaxis
         M_Line2 = M_Chart.Series.Add(SeriesType.Line)
         M_Line2.Name = "Realtime indicator 2"
 
-        ' M_Line2 uses only the right-hand 0..100 scale.
+        ' M_Line2 uses only the secondary 0..100 scale.
         M_Line2.DisplayOnAxis(StandardAxis.PrimaryY, False)
         M_Line2.DisplayOnAxis(StandardAxis.SecondaryY, True)
         M_Line2.UseXValues = True
@@ -482,8 +482,8 @@ Public Class FormSyncYaxis
         Dim chart1YAxisRulerRange As NRange1DD = chart1.Axis(StandardAxis.PrimaryY).Scale.RulerRange
         ' The ruler ends are turned into fractions of the primary view range. For example, a view
         ' of -1000..1000 with a ruler of -500..500 gives 0.25 and 0.75.
-        Dim modeRatio1 As Double = chart1YAxisViewRange.GetValueFactor(chart1YAxisRulerRange.Begin)
-        Dim modeRatio2 As Double = chart1YAxisViewRange.GetValueFactor(chart1YAxisRulerRange.[End])
+        Dim beginFactor As Double = chart1YAxisViewRange.GetValueFactor(chart1YAxisRulerRange.Begin)
+        Dim endFactor As Double = chart1YAxisViewRange.GetValueFactor(chart1YAxisRulerRange.[End])
 
         For Each axis As NAxis In chart1.Axes
 
@@ -491,7 +491,7 @@ Public Class FormSyncYaxis
             ' follow it.
             If Not axis.AxisId = StandardAxis.PrimaryY AndAlso axis.AxisOrientation = AxisOrientation.Y Then
                 ' ZoomIn
-                Dim viewRange As NRange1DD = axis.ViewRange, delta As Double = viewRange.[End] - viewRange.Begin, begin As Double = viewRange.Begin + modeRatio1 * delta, [end] As Double = viewRange.Begin + modeRatio2 * delta
+                Dim viewRange As NRange1DD = axis.ViewRange, delta As Double = viewRange.[End] - viewRange.Begin, begin As Double = viewRange.Begin + beginFactor * delta, [end] As Double = viewRange.Begin + endFactor * delta
                 axis.PagingView.ZoomIn(New NRange1DD(begin, [end]), 0.0000001)
             End If
         Next axis
