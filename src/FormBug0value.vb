@@ -23,7 +23,7 @@ Public Class FormBug0value
         NLicenseManager.Instance.SetLicense(license)
         NLicenseManager.Instance.LockLicense = True
 
-        CType(NChartControl1.Legends(0), NContentPanel).Visible = False
+        NChartControl1.Legends(0).Visible = False
 
         'Create main series timeline
         M_Chart2 = New NCartesianChart
